@@ -38,7 +38,7 @@ Partial Public Class frmAbout
         End Try
     End Sub
 
-    Private Sub linkLabel3_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
+    Private Sub linkLabel3_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel3.LinkClicked
         Try
             Process.Start("http://www.ccel.org/")
         Catch ex As Exception

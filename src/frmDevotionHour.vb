@@ -67,7 +67,7 @@ Public Class frmDevotionHour
         Me.SetStyle(ControlStyles.UserPaint, True)
         Me.SetStyle(ControlStyles.AllPaintingInWmPaint, True)
 
-        imgSky = New Bitmap(Application.StartupPath & "\background.jpg")
+        imgSky = New Bitmap(IO.Path.Combine(Application.StartupPath, "background.jpg"))
         nt.Visible = False
         ' The registry Run value decides the check mark, replacing the designer's default.
         mnuStartOnWindows.Checked = StartUpMode()
@@ -249,7 +249,8 @@ Public Class frmDevotionHour
     ''' shows as empty text.
     ''' </summary>
     Public Function getDevotion(ByVal MonthIndex As Integer, ByVal DayName As String) As Boolean
-
+        lastMonth = Months(MonthIndex)
+        lastDay = DayName
 
         If RadioButton1.Checked Then
 
@@ -433,6 +434,7 @@ Public Class frmDevotionHour
     Private Sub DateTimePicker1_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DateTimePicker1.ValueChanged
         Dim Text As String = DateTimePicker1.Text
         Dim sp() As String = Text.Split("/".ToCharArray())
+        CurrentDate = DateTimePicker1.Value
 
         getDevotion(DateTimePicker1.Value.Month, sp(1))
     End Sub

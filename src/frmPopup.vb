@@ -10,7 +10,7 @@ Public Class frmPopup
 		MyBase.New()
          Me.InitializeComponent()
          ' A missing background.jpg throws here, so the popup cannot be created.
-         bg = New Bitmap(Application.StartupPath & "\background.jpg")
+         bg = New Bitmap(IO.Path.Combine(Application.StartupPath, "background.jpg"))
 
 	End Sub
 
