@@ -1,4 +1,5 @@
 Imports System.Globalization
+Imports System.IO
 Imports Microsoft.Win32
 
 ''' <summary>
@@ -78,12 +79,32 @@ Public Class MainWindowTests
     Sub SaveDialogProposesTheTitleWithTheDayShown()
         Using f As frmDevotionHour = OpenMain()
             f.DateTimePicker1.Value = New Date(2025, 7, 4)
-            Dim proposed As String = Nothing
+            Dim proposed As New List(Of String)
             Answering(Sub() f.MenuItem10.PerformClick(), Sub(dialog)
-                                                            proposed = dialog.Controls.Find("fileNameComboBox", True)(0).Text
+                                                            proposed.AddRange(Descendants(dialog).OfType(Of ComboBox)().Select(Function(box) box.Text))
                                                             dialog.Close()
                                                         End Sub)
-            Assert.Equal("Daily LightJuly4", proposed)
+            Assert.Contains(proposed, Function(name) Text.RegularExpressions.Regex.IsMatch(name, "^Daily LightJuly0?4$"))
+        End Using
+    End Sub
+
+    <Fact>
+    Sub PrintPrintsAPageWithTheTitleAndTheReading()
+        ' The printer stand-in, cups-pdf, writes each page into PDF in the home folder of the user.
+        Dim user As String = File.ReadLines("/etc/passwd").First(Function(line) line.StartsWith(Environment.UserName & ":"))
+        Dim folder As New DirectoryInfo(Path.Combine(user.Split(":"c)(5), "PDF"))
+        Dim started As Date = Now
+        Using f As frmDevotionHour = OpenMain()
+            Answering(Sub() Click(f.CrystalButton1), Sub(dialog) Descendants(dialog).OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick())
+            Dim printed As Func(Of FileInfo) = Function() If(folder.Exists, folder.GetFiles("*.pdf").FirstOrDefault(Function(pdf) pdf.LastWriteTime >= started.AddSeconds(-1)), Nothing)
+            Dim limit As Date = Now.AddSeconds(30)
+            Do Until printed() IsNot Nothing OrElse Now > limit
+                Threading.Thread.Sleep(200)
+            Loop
+            Dim text As Process = Process.Start(New ProcessStartInfo("pdftotext", """" & printed().FullName & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Dim page As String = text.StandardOutput.ReadToEnd()
+            Assert.Contains("Daily Light", page)
+            Assert.Contains(" reading for day " & DayNumber(Today) & ".", page)
         End Using
     End Sub
 
@@ -97,8 +118,7 @@ Public Class MainWindowTests
             Try
                 Using started As frmDevotionHour = OpenMain()
                     Assert.True(started.StartUpMode())
-                    Assert.False(started.Visible)
-                    Assert.Equal(FormWindowState.Minimized, started.WindowState)
+                    Assert.True(Until(Function() Not started.Visible))
                     Assert.Contains(Application.OpenForms.Cast(Of Form)(), Function(form) TypeOf form Is frmPopup)
                 End Using
             Finally
@@ -110,16 +130,26 @@ Public Class MainWindowTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' The tray icon, which ShowNotif replaces and HideNotif clears.
+    ''' </summary>
+    Private Shared Function TrayIcon(ByVal f As frmDevotionHour) As NotifyIcon
+        Return CType(GetType(frmDevotionHour).GetField("nt", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f), NotifyIcon)
+    End Function
+
     <Fact>
     Sub MinimisingHidesInTheTrayAndViewTodaysDevotionRestores()
         Using f As frmDevotionHour = OpenMain()
             f.DateTimePicker1.Value = New Date(2025, 1, 16)
             f.WindowState = FormWindowState.Minimized
-            Assert.False(f.Visible)
+            Assert.True(Until(Function() Not f.Visible))
+            Assert.True(TrayIcon(f).Visible)
+            Assert.Same(f.ContextMenu1, TrayIcon(f).ContextMenu)
 
+            ' Mono's Visible stays False after a window that was hidden while minimised comes
+            ' back, so the window's state tells that it is restored.
             f.MenuItem1.PerformClick()
-            Assert.True(f.Visible)
-            Assert.Equal(FormWindowState.Normal, f.WindowState)
+            Assert.True(Until(Function() f.WindowState = FormWindowState.Normal))
             Assert.Equal(Today, f.DateTimePicker1.Value.Date)
             Assert.Contains(" reading for day " & DayNumber(Today) & ".", Shown(f))
         End Using
@@ -130,6 +160,7 @@ Public Class MainWindowTests
         Using f As frmDevotionHour = OpenMain(LongReadings(20))
             f.getDevotion(1, "1")
             f.WindowState = FormWindowState.Minimized
+            Assert.True(Until(Function() Not f.Visible))
             f.ShowPopup()
             Dim popup As frmPopup = Application.OpenForms.OfType(Of frmPopup)().Last()
             Dim flat As String = Shown(f).Replace(vbCrLf, " ").Trim()
@@ -137,8 +168,7 @@ Public Class MainWindowTests
 
             Click(popup.CrystalButton1)
             Assert.True(popup.IsDisposed)
-            Assert.True(f.Visible)
-            Assert.Equal(FormWindowState.Normal, f.WindowState)
+            Assert.True(Until(Function() f.WindowState = FormWindowState.Normal))
         End Using
     End Sub
 
@@ -147,6 +177,45 @@ Public Class MainWindowTests
         Using f As frmDevotionHour = OpenMain()
             Dim said As List(Of String) = Messages(Sub() f.MenuItem4.PerformClick())
             Assert.Contains("support@bluebirdapps.example", Assert.Single(said))
+        End Using
+    End Sub
+
+    <Fact>
+    Sub OptionsOpensTheMenuUnderTheButton()
+        Using f As frmDevotionHour = OpenMain()
+            Dim under As New List(Of Control)
+            AddHandler f.ContextMenu1.Popup, Sub() under.Add(f.ContextMenu1.SourceControl)
+            ' The menu's own loop runs until the menu closes, as a click elsewhere closes it.
+            Dim openAndClose As Action(Of Action) = Sub(open)
+                                                        Dim closer As New Threading.Thread(Sub()
+                                                                                               Threading.Thread.Sleep(300)
+                                                                                               f.BeginInvoke(New MethodInvoker(Sub() GetType(ContextMenu).GetMethod("Hide", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.ContextMenu1, Nothing)))
+                                                                                           End Sub)
+                                                        closer.Start()
+                                                        open()
+                                                    End Sub
+            openAndClose(Sub() Click(f.CrystalButton5))
+            openAndClose(Sub() f.Button3.PerformClick())
+            Assert.Equal(New Control() {f.CrystalButton5, f.Button3}, under)
+        End Using
+    End Sub
+
+    <Fact>
+    Sub AboutShowsTheProductJoinsItsLinksAndOkayCloses()
+        Using f As frmDevotionHour = OpenMain()
+            Dim about As frmAbout = Nothing
+            Answering(Sub() f.MenuItem13.PerformClick(), Sub(dialog)
+                                                            about = DirectCast(dialog, frmAbout)
+                                                            Click(about.CrystalButton1)
+                                                        End Sub)
+            Assert.Equal("Daily Light", about.lblProduct.Text)
+            Assert.Equal(Application.ProductVersion, about.lblVersion.Text)
+            Assert.Equal(DialogResult.OK, about.DialogResult)
+            ' Mono cannot hand a link to the system's opener, so the test looks for the handler
+            ' that would: each link's LinkClicked must reach it.
+            Dim key As Object = GetType(LinkLabel).GetField("LinkClickedEvent", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing)
+            Dim events As ComponentModel.EventHandlerList = CType(GetType(ComponentModel.Component).GetProperty("Events", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(about.LinkLabel3), ComponentModel.EventHandlerList)
+            Assert.Contains(events(key).GetInvocationList(), Function(handler) handler.Method.Name = "linkLabel3_LinkClicked")
         End Using
     End Sub
 

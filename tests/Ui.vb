@@ -18,6 +18,11 @@ Module Ui
         Try
             Dim f As New frmDevotionHour
             f.Show()
+            ' The window manager maps the window before it takes requests such as minimising.
+            For i As Integer = 1 To 10
+                Application.DoEvents()
+                Threading.Thread.Sleep(20)
+            Next
             Return f
         Finally
             Directory.SetCurrentDirectory(here)
@@ -45,6 +50,18 @@ Module Ui
     ''' </summary>
     Function DayNumber(ByVal d As Date) As Integer
         Return New Date(2024, d.Month, d.Day).DayOfYear
+    End Function
+
+    ''' <summary>
+    ''' Lets the window system deliver its events until done holds, for three seconds at most.
+    ''' </summary>
+    Function Until(ByVal done As Func(Of Boolean)) As Boolean
+        Dim limit As Date = Now.AddSeconds(3)
+        Do Until done() OrElse Now > limit
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+        Return done()
     End Function
 
     ''' <summary>
@@ -94,12 +111,20 @@ Module Ui
         Return seen
     End Function
 
+    Function Descendants(ByVal c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control)().SelectMany(Function(child) Descendants(child).Prepend(child))
+    End Function
+
     ''' <summary>
     ''' Runs action, closing the message boxes it shows, and returns their texts.
     ''' </summary>
     Function Messages(ByVal action As Action) As List(Of String)
+        Return Answering(action, Sub(box) box.Close()).ConvertAll(AddressOf MessageText)
+    End Function
+
+    Function MessageText(ByVal box As Form) As String
         ' Mono's message box keeps its text in the field msgbox_text.
-        Return Answering(action, Sub(box) box.Close()).ConvertAll(Function(box) CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box)))
+        Return CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box))
     End Function
 
 End Module

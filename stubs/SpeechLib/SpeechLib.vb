@@ -199,7 +199,7 @@ Public Class SpVoice
         speaking.StandardInput.Close()
         speaking.WaitForExit()
         If wav IsNot Nothing Then
-            Dim sox As Process = Start("sox", String.Format("""{0}"" -r {1} -b {2} -c {3} ""{4}""", wav, format \ 1000, format Mod 1000 \ 10, format Mod 10, target), False)
+            Dim sox As Process = Start("sox", String.Format("""{0}"" -r {1} -b {2} -c {3} ""{4}""", wav, format \ 1000, (format Mod 1000) \ 10, format Mod 10, target), False)
             sox.WaitForExit()
             File.Delete(wav)
             If sox.ExitCode <> 0 Then Throw New IOException("sox could not write " & target)

@@ -1,0 +1,23 @@
+Imports System.Globalization
+
+''' <summary>
+''' getDevotion cuts each day's morning and evening reading out of dailylight.dat.
+''' </summary>
+<Collection("Display")>
+Public Class ReadingsTests
+
+    <Fact>
+    Sub EveryDayOfALeapYearHasItsOwnMorningAndEvening()
+        Using f As frmDevotionHour = OpenMain()
+            For day As Integer = 1 To 366
+                Dim d As Date = New Date(2024, 1, 1).AddDays(day - 1)
+                Dim heading As String = d.ToString("MMMM", CultureInfo.InvariantCulture).ToUpper() & " " & d.Day
+                For Each part As String In {"Morning", "Evening"}
+                    ' The reading's own line break before the next heading becomes a space.
+                    Assert.Matches("^" & heading & " " & part & "\r\n\r\n " & part & " reading for day " & day & "\. ?\r\n\r\n$", f.getDevotion(d, part = "Morning"))
+                Next
+            Next
+        End Using
+    End Sub
+
+End Class
