@@ -110,8 +110,8 @@ Public Class frmDevotionHour
             Dim NextDay As String = ""
 
 
-            'Get the next day.
-            If dt.Day = Date.DaysInMonth(dt.Year, dt.Month) Then
+            'Get the next day. The data holds February 29, so months end as in a leap year (2000).
+            If dt.Day = Date.DaysInMonth(2000, dt.Month) Then
                 If dt.Month + 1 > 12 Then
                     NextDay = "$"
                 Else

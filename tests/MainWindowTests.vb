@@ -219,4 +219,73 @@ Public Class MainWindowTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' What area of c shows on the screen, or, without an area, what c paints of itself.
+    ''' </summary>
+    Private Shared Function Face(ByVal c As Control, Optional ByVal area As Drawing.Rectangle = Nothing) As Drawing.Bitmap
+        If area.IsEmpty Then
+            Dim image As New Drawing.Bitmap(c.Width, c.Height)
+            c.DrawToBitmap(image, New Drawing.Rectangle(0, 0, c.Width, c.Height))
+            Return image
+        End If
+        Dim shot As New Drawing.Bitmap(area.Width, area.Height)
+        Using g As Drawing.Graphics = Drawing.Graphics.FromImage(shot)
+            g.CopyFromScreen(c.PointToScreen(area.Location), Drawing.Point.Empty, area.Size)
+        End Using
+        Return shot
+    End Function
+
+    Private Shared Function SameFace(ByVal a As Drawing.Bitmap, ByVal b As Drawing.Bitmap) As Boolean
+        For x As Integer = 0 To a.Width - 1
+            For y As Integer = 0 To a.Height - 1
+                If a.GetPixel(x, y) <> b.GetPixel(x, y) Then Return False
+            Next
+        Next
+        Return True
+    End Function
+
+    <Fact>
+    Sub ClockRedrawsEachSecondAndButtonsShowHoverAndPressedFaces()
+        Using f As frmDevotionHour = OpenMain()
+            ' The clock in the top band, as the screen shows it.
+            Dim clock As New Drawing.Rectangle(180, 0, 220, 40)
+            Dim before As Drawing.Bitmap = Face(f, clock)
+            Dim later As Date = Now.AddSeconds(1.5)
+            Until(Function() Now > later)
+            Assert.False(SameFace(before, Face(f, clock)))
+
+            Dim button As crystalButton = f.CrystalButton1
+            Dim normal As Drawing.Bitmap = Face(button)
+            Dim raise As Action(Of String, EventArgs) = Sub(name, e) GetType(Control).GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(button, {e})
+            raise("OnMouseEnter", EventArgs.Empty)
+            Dim hover As Drawing.Bitmap = Face(button)
+            raise("OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
+            Dim pressed As Drawing.Bitmap = Face(button)
+            raise("OnMouseLeave", EventArgs.Empty)
+            Assert.False(SameFace(normal, hover))
+            Assert.False(SameFace(normal, pressed))
+            Assert.False(SameFace(hover, pressed))
+            Assert.True(SameFace(normal, Face(button)))
+        End Using
+    End Sub
+
+    <Fact>
+    Sub ExitEndsTheProgram()
+        ' Exit ends the process that it runs in, so the program runs on its own here, and xdotool
+        ' clicks Options and picks the menu's last item, Exit.
+        Dim options As Drawing.Point
+        Using f As frmDevotionHour = OpenMain()
+            options = New Drawing.Point(f.CrystalButton5.Left + f.CrystalButton5.Width \ 2, f.CrystalButton5.Top + f.CrystalButton5.Height \ 2)
+        End Using
+        Dim program As Process = Process.Start(New ProcessStartInfo("mono", "DailyLight.exe") With {.UseShellExecute = False, .WorkingDirectory = AppDomain.CurrentDomain.BaseDirectory})
+        Try
+            Dim find As Process = Process.Start(New ProcessStartInfo("xdotool", "search --sync --onlyvisible --name ""^Daily Light$""") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Dim window As String = find.StandardOutput.ReadLine()
+            Process.Start("xdotool", String.Format("sleep 1 mousemove --window {0} {1} {2} click 1 sleep 1 key Up Return", window, options.X, options.Y)).WaitForExit()
+            Assert.True(program.WaitForExit(10000))
+        Finally
+            If Not program.HasExited Then program.Kill()
+        End Try
+    End Sub
+
 End Class

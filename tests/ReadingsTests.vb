@@ -7,7 +7,7 @@ Imports System.Globalization
 Public Class ReadingsTests
 
     <Fact>
-    Sub EveryDayOfALeapYearHasItsOwnMorningAndEvening()
+    Sub EveryDayHasItsOwnMorningAndEvening()
         Using f As frmDevotionHour = OpenMain()
             For day As Integer = 1 To 366
                 Dim d As Date = New Date(2024, 1, 1).AddDays(day - 1)
@@ -17,6 +17,8 @@ Public Class ReadingsTests
                     Assert.Matches("^" & heading & " " & part & "\r\n\r\n " & part & " reading for day " & day & "\. ?\r\n\r\n$", f.getDevotion(d, part = "Morning"))
                 Next
             Next
+            ' In a common year February 28's evening still ends where February 29 begins.
+            Assert.Matches("^FEBRUARY 28 Evening\r\n\r\n Evening reading for day 59\. \r\n\r\n$", f.getDevotion(New Date(2025, 2, 28), False))
         End Using
     End Sub
 
