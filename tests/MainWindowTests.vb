@@ -101,6 +101,7 @@ Public Class MainWindowTests
             Do Until printed() IsNot Nothing OrElse Now > limit
                 Threading.Thread.Sleep(200)
             Loop
+            Assert.NotNull(printed())
             Dim text As Process = Process.Start(New ProcessStartInfo("pdftotext", """" & printed().FullName & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
             Dim page As String = text.StandardOutput.ReadToEnd()
             Assert.Contains("Daily Light", page)
@@ -279,7 +280,7 @@ Public Class MainWindowTests
         End Using
         Dim program As Process = Process.Start(New ProcessStartInfo("mono", "DailyLight.exe") With {.UseShellExecute = False, .WorkingDirectory = AppDomain.CurrentDomain.BaseDirectory})
         Try
-            Dim find As Process = Process.Start(New ProcessStartInfo("xdotool", "search --sync --onlyvisible --name ""^Daily Light$""") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Dim find As Process = Process.Start(New ProcessStartInfo("timeout", "20 xdotool search --sync --onlyvisible --name ""^Daily Light$""") With {.UseShellExecute = False, .RedirectStandardOutput = True})
             Dim window As String = find.StandardOutput.ReadLine()
             Process.Start("xdotool", String.Format("sleep 1 mousemove --window {0} {1} {2} click 1 sleep 1 key Up Return", window, options.X, options.Y)).WaitForExit()
             Assert.True(program.WaitForExit(10000))

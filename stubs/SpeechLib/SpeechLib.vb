@@ -153,7 +153,8 @@ Public Class SpVoice
     ''' <summary>
     ''' Queues the text for espeak-ng with the voice, Rate and Volume set now, to the device or the
     ''' file that AudioOutputStream names now. Rate -10 to 10 halves to doubles espeak-ng's normal
-    ''' 175 words a minute. Without SVSFlagsAsync it returns once the text is spoken.
+    ''' 175 words a minute; Volume 0 to 100 is its amplitude, 100 being its normal loudness.
+    ''' Without SVSFlagsAsync it returns once the text is spoken.
     ''' </summary>
     Public Function Speak(ByVal Text As String, ByVal Flags As SpeechVoiceSpeakFlags) As Integer
         If (Flags And SpeechVoiceSpeakFlags.SVSFPurgeBeforeSpeak) <> 0 Then
