@@ -92,11 +92,11 @@ Public Class MainWindowTests
     Sub PrintPrintsAPageWithTheTitleAndTheReading()
         ' The printer stand-in, cups-pdf, writes each page into PDF in the home folder of the user.
         Dim user As String = File.ReadLines("/etc/passwd").First(Function(line) line.StartsWith(Environment.UserName & ":"))
-        Dim folder As New DirectoryInfo(Path.Combine(user.Split(":"c)(5), "PDF"))
+        Dim folder As String = Path.Combine(user.Split(":"c)(5), "PDF")
         Dim started As Date = Now
         Using f As frmDevotionHour = OpenMain()
             Answering(Sub() Click(f.CrystalButton1), Sub(dialog) Descendants(dialog).OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick())
-            Dim printed As Func(Of FileInfo) = Function() If(folder.Exists, folder.GetFiles("*.pdf").FirstOrDefault(Function(pdf) pdf.LastWriteTime >= started.AddSeconds(-1)), Nothing)
+            Dim printed As Func(Of FileInfo) = Function() If(Directory.Exists(folder), New DirectoryInfo(folder).GetFiles("*.pdf").FirstOrDefault(Function(pdf) pdf.LastWriteTime >= started.AddSeconds(-1)), Nothing)
             Dim limit As Date = Now.AddSeconds(30)
             Do Until printed() IsNot Nothing OrElse Now > limit
                 Threading.Thread.Sleep(200)
