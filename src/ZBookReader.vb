@@ -36,7 +36,7 @@ Namespace bookreader
             lines.Clear()
             Dim width As Integer = Me.ClientSize.Width - vScrollBar1.Width - 8
             Dim line As String = ""
-            Using g As Graphics = Graphics.FromImage(New Bitmap(1, 1))
+            Using b As New Bitmap(1, 1), g As Graphics = Graphics.FromImage(b)
                 For Each word As String In words
                     If word = "\n" Then
                         lines.Add(line)
