@@ -100,6 +100,7 @@ Public Class SpVoice
     Public Property Rate As Integer = 0
 
     Private _output As ISpeechObjectToken
+    Private voices As List(Of ISpeechObjectToken)
     Private speaking As Process
     ''' <summary>
     ''' The last queued speech; each Speak runs after the one before it.
@@ -125,10 +126,12 @@ Public Class SpVoice
 
     ''' <summary>
     ''' espeak-ng's English voices in its own order of preference, leaving out the variants and the
-    ''' mbrola voices, which need more than espeak-ng. Without espeak-ng there are none.
+    ''' mbrola voices, which need more than espeak-ng. Without espeak-ng there are none. They are
+    ''' asked for once, as ZSpeak asks for them on each change of its settings.
     ''' </summary>
     Public Function GetVoices(ByVal RequiredAttributes As String, ByVal OptionalAttributes As String) As List(Of ISpeechObjectToken)
-        Dim voices As New List(Of ISpeechObjectToken)
+        If voices IsNot Nothing Then Return voices
+        voices = New List(Of ISpeechObjectToken)
         Try
             Dim p As Process = Start("espeak-ng", "--voices=en", True)
             Dim line As String = p.StandardOutput.ReadLine()
