@@ -90,18 +90,15 @@ Public Class MainWindowTests
 
     <Fact>
     Sub PrintPrintsAPageWithTheTitleAndTheReading()
-        ' The printer stand-in, cups-pdf, writes each page into PDF in the home folder of the user.
+        ' The printer stand-in, cups-pdf, writes each page into PDF in the home folder of the user;
+        ' a page counts once its file is whole.
         Dim user As String = File.ReadLines("/etc/passwd").First(Function(line) line.StartsWith(Environment.UserName & ":"))
         Dim folder As String = Path.Combine(user.Split(":"c)(5), "PDF")
         Dim started As Date = Now
         Using f As frmDevotionHour = OpenMain()
             Answering(Sub() Click(f.CrystalButton1), Sub(dialog) Descendants(dialog).OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick())
-            Dim printed As Func(Of FileInfo) = Function() If(Directory.Exists(folder), New DirectoryInfo(folder).GetFiles("*.pdf").FirstOrDefault(Function(pdf) pdf.LastWriteTime >= started.AddSeconds(-1)), Nothing)
-            Dim limit As Date = Now.AddSeconds(30)
-            Do Until printed() IsNot Nothing OrElse Now > limit
-                Threading.Thread.Sleep(200)
-            Loop
-            Assert.NotNull(printed())
+            Dim printed As Func(Of FileInfo) = Function() If(Directory.Exists(folder), New DirectoryInfo(folder).GetFiles("*.pdf").FirstOrDefault(Function(pdf) pdf.LastWriteTime >= started.AddSeconds(-1) AndAlso File.ReadAllText(pdf.FullName).TrimEnd().EndsWith("%%EOF")), Nothing)
+            Assert.True(Until(Function() printed() IsNot Nothing, 30))
             Dim text As Process = Process.Start(New ProcessStartInfo("pdftotext", """" & printed().FullName & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
             Dim page As String = text.StandardOutput.ReadToEnd()
             Assert.Contains("Daily Light", page)

@@ -53,10 +53,11 @@ Module Ui
     End Function
 
     ''' <summary>
-    ''' Lets the window system deliver its events until done holds, for three seconds at most.
+    ''' Lets the window system deliver its events until done holds, for three seconds or the
+    ''' seconds given at most.
     ''' </summary>
-    Function Until(ByVal done As Func(Of Boolean)) As Boolean
-        Dim limit As Date = Now.AddSeconds(3)
+    Function Until(ByVal done As Func(Of Boolean), Optional ByVal seconds As Integer = 3) As Boolean
+        Dim limit As Date = Now.AddSeconds(seconds)
         Do Until done() OrElse Now > limit
             Application.DoEvents()
             Threading.Thread.Sleep(20)
