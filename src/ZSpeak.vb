@@ -195,7 +195,7 @@ Public Class ZSpeak
 
     ''' <summary>
     ''' Rebuilds the voice and both lists. If the voice list is empty, the placeholder is added and
-    ''' the method returns before lstOutput is created.
+    ''' speech is disabled, but the devices are still listed.
     ''' </summary>
     Private Sub CreateVoice()
         Try
@@ -221,7 +221,6 @@ Public Class ZSpeak
             Else
                 Me.lstVoices.Add("(No voices available)")
                 Me.VoiceEnable = False
-                Return
 
             End If
 

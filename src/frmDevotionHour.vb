@@ -58,8 +58,8 @@ Public Class frmDevotionHour
         AddHandler Microsoft.Win32.SystemEvents.SessionEnding, AddressOf OnShuttingDown
         AddHandler Microsoft.Win32.SystemEvents.SessionEnded, AddressOf OnShutDown
 
-        ' The data file must be loaded before any reading is requested. Its relative path resolves
-        ' against the current directory, while background.jpg uses StartupPath.
+        ' The data file must be loaded before any reading is requested. Like background.jpg, it is
+        ' read from the program's folder, whatever the current directory.
         loadDailyLight()
 
         ' Double buffering with user paint avoids flicker from the repaint every second.
@@ -87,7 +87,7 @@ Public Class frmDevotionHour
 
     Public Sub loadDailyLight()
         ' A missing file throws here and the form cannot be built.
-        Dim sr As New StreamReader("dailylight.dat")
+        Dim sr As New StreamReader(IO.Path.Combine(Application.StartupPath, "dailylight.dat"))
         dailylightData = sr.ReadToEnd()
         sr.Close()
 
@@ -134,7 +134,8 @@ Public Class frmDevotionHour
                 If morning Then
                     FoundType = CurrentMonth & " " & CurrentDay
                     NextDay = "EVENING"
-                    regexString = FoundType & ".*?" & NextDay.ToUpper
+                    ' Only the upper-case marker ends the morning; "evening" in its text does not.
+                    regexString = FoundType & ".*?(?-i:" & NextDay.ToUpper & ")"
                     'This will find morning
                     r = New Regex(regexString, RegexOptions.IgnoreCase Or RegexOptions.Compiled Or RegexOptions.Singleline Or RegexOptions.CultureInvariant)
                     Dim f As String = r.Match(FoundDay).ToString
@@ -197,8 +198,9 @@ Public Class frmDevotionHour
             End If
 
         Catch ex As Exception
-            ' After an exception the function falls through and returns Nothing, not "".
+            ' A day section that cannot be cut, such as one without its marker, counts as not found.
             Console.WriteLine(ex.Message & ex.StackTrace)
+            Return ""
         End Try
 
     End Function
@@ -428,15 +430,12 @@ Public Class frmDevotionHour
     End Sub
 
     ''' <summary>
-    ''' Assumes the short date shows as month/day/year, so for "1/16" plus the year, sp(1) is "16".
-    ''' Any other date order gives the wrong day or a parse error.
+    ''' Takes the day from the picker's value, so the date order it shows does not matter.
     ''' </summary>
     Private Sub DateTimePicker1_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DateTimePicker1.ValueChanged
-        Dim Text As String = DateTimePicker1.Text
-        Dim sp() As String = Text.Split("/".ToCharArray())
         CurrentDate = DateTimePicker1.Value
 
-        getDevotion(DateTimePicker1.Value.Month, sp(1))
+        getDevotion(DateTimePicker1.Value.Month, DateTimePicker1.Value.Day.ToString)
     End Sub
 
     Public Sub ShowPopup()

@@ -14,7 +14,8 @@ Public Class MainWindowTests
 
     <Fact>
     Sub StartShowsTodaysReadingForTheTimeOfDay()
-        Using f As frmDevotionHour = OpenMain()
+        ' Started from another folder, as the Run key starts it.
+        Using f As frmDevotionHour = OpenMain(Path.GetTempPath())
             Dim part As String = If(Now.Hour > 12, "Evening", "Morning")
             Assert.Equal(Today, f.DateTimePicker1.Value.Date)
             Assert.StartsWith(Heading(Today, part), Shown(f))
@@ -47,12 +48,25 @@ Public Class MainWindowTests
             f.RadioButton2.Checked = True
             Assert.StartsWith(Heading(New Date(2025, 5, 5), "Evening"), Shown(f))
             Assert.Contains("Evening reading for day " & DayNumber(New Date(2025, 5, 5)) & ".", Shown(f))
+
+            ' Where the picker shows the day first, or with no slashes, it is still that day.
+            Dim culture As CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+            Try
+                For Each name As String In {"en-GB", "de-DE"}
+                    Threading.Thread.CurrentThread.CurrentCulture = New CultureInfo(name)
+                    f.DateTimePicker1.Value = f.DateTimePicker1.Value.AddDays(2)
+                    Assert.StartsWith(Heading(f.DateTimePicker1.Value, "Evening"), Shown(f))
+                Next
+            Finally
+                Threading.Thread.CurrentThread.CurrentCulture = culture
+            End Try
         End Using
     End Sub
 
     <Fact>
     Sub LongReadingScrollsToItsLastLineAndANewOneStartsAtTheTop()
-        Using f As frmDevotionHour = OpenMain(LongReadings(40))
+        Using f As frmDevotionHour = OpenMain()
+            UseReadings(f, LongReadings(40))
             f.getDevotion(1, "1")
             Dim bar As VScrollBar = f.ZBookReader1.vScrollBar1
             ' Each long word takes a line of its own, after the heading and a blank line.
@@ -155,7 +169,8 @@ Public Class MainWindowTests
 
     <Fact>
     Sub PopupShowsTheReadingCutOnOneLineAndItsButtonRestores()
-        Using f As frmDevotionHour = OpenMain(LongReadings(20))
+        Using f As frmDevotionHour = OpenMain()
+            UseReadings(f, LongReadings(20))
             f.getDevotion(1, "1")
             f.WindowState = FormWindowState.Minimized
             Assert.True(Until(Function() Not f.Visible))

@@ -22,4 +22,18 @@ Public Class ReadingsTests
         End Using
     End Sub
 
+    <Fact>
+    Sub OnlyTheUpperCaseMarkerEndsTheMorningAndADayWithoutItShowsNothing()
+        Using f As frmDevotionHour = OpenMain()
+            UseReadings(f, "JANUARY 1" & vbCrLf & "Walk in the light this evening." & vbCrLf & "EVENING" & vbCrLf & "Rest." & vbCrLf & vbCrLf &
+                           "JANUARY 2" & vbCrLf & "Evening has no marker here." & vbCrLf & vbCrLf & "JANUARY 3" & vbCrLf)
+            f.RadioButton1.Checked = True
+            f.getDevotion(1, "1")
+            Assert.Equal("JANUARY 1 Morning" & vbCrLf & vbCrLf & " Walk in the light this evening." & vbCrLf & vbCrLf, Shown(f))
+            f.RadioButton2.Checked = True
+            f.getDevotion(1, "2")
+            Assert.Equal("", Shown(f))
+        End Using
+    End Sub
+
 End Class

@@ -10,28 +10,20 @@ Public Class SpeechTests
     <Fact>
     Sub SpeakHandsTheReadingToTheSpeechProgramAndStopEndsIt()
         ' In place of espeak-ng's speaking, a program that keeps what it is given and then waits.
-        Dim bin As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
-        Directory.CreateDirectory(bin)
-        File.WriteAllText(Path.Combine(bin, "espeak-ng"), "#!/bin/sh" & vbLf &
-            "case ""$1"" in --voices*) exec /usr/bin/espeak-ng ""$@"";; esac" & vbLf &
-            "echo $$ > """ & bin & "/pid""; cat > """ & bin & "/spoken""; exec sleep 60" & vbLf)
-        Process.Start("chmod", "+x """ & Path.Combine(bin, "espeak-ng") & """").WaitForExit()
-        Dim searched As String = Environment.GetEnvironmentVariable("PATH")
-        Environment.SetEnvironmentVariable("PATH", bin & ":" & searched)
-        Try
-            Using f As frmDevotionHour = OpenMain()
-                f.MenuItem9.PerformClick()
-                Dim spoken As String = Path.Combine(bin, "spoken")
-                Assert.True(Until(Function() File.Exists(spoken) AndAlso File.ReadAllText(spoken).Length > 0))
-                Assert.Contains(" reading for day " & DayNumber(Today) & ".", File.ReadAllText(spoken))
+        WithProgram("espeak-ng", "case ""$1"" in --voices*) exec /usr/bin/espeak-ng ""$@"";; esac" & vbLf &
+            "echo $$ > ""$(dirname ""$0"")/pid""; cat > ""$(dirname ""$0"")/spoken""; exec sleep 60",
+            Sub(bin)
+                Using f As frmDevotionHour = OpenMain()
+                    f.MenuItem9.PerformClick()
+                    Dim spoken As String = Path.Combine(bin, "spoken")
+                    Assert.True(Until(Function() File.Exists(spoken) AndAlso File.ReadAllText(spoken).Length > 0))
+                    Assert.Contains(" reading for day " & DayNumber(Today) & ".", File.ReadAllText(spoken))
 
-                Dim speaking As Process = Process.GetProcessById(CInt(File.ReadAllText(Path.Combine(bin, "pid"))))
-                f.MenuItem12.PerformClick()
-                Assert.True(speaking.WaitForExit(3000))
-            End Using
-        Finally
-            Environment.SetEnvironmentVariable("PATH", searched)
-        End Try
+                    Dim speaking As Process = Process.GetProcessById(CInt(File.ReadAllText(Path.Combine(bin, "pid"))))
+                    f.MenuItem12.PerformClick()
+                    Assert.True(speaking.WaitForExit(3000))
+                End Using
+            End Sub)
     End Sub
 
     <Theory>
@@ -89,6 +81,20 @@ Public Class SpeechTests
             Assert.Equal(5, zSpeakHelper.speechobj.SpeechRate)
             Assert.Equal(80, zSpeakHelper.speechobj.SpeechVolume)
         End Using
+
+        ' With no voice at all the dialog still opens, lists the device and says so.
+        WithProgram("espeak-ng", "exit 0",
+            Sub(bin)
+                Using f As frmDevotionHour = OpenMain()
+                    Dim options As frmSpeechOptions = Nothing
+                    Answering(Sub() f.MenuItem11.PerformClick(), Sub(dialog)
+                                                                    options = DirectCast(dialog, frmSpeechOptions)
+                                                                    options.Button3.PerformClick()
+                                                                End Sub)
+                    Assert.Equal("This computer does not support Microsoft Text To Speech.", options.Label6.Text)
+                    Assert.Equal(New Object() {"Default audio device"}, options.lstDevices.Items.Cast(Of Object)())
+                End Using
+            End Sub)
     End Sub
 
 End Class

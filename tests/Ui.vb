@@ -9,8 +9,8 @@ Imports System.Reflection
 Module Ui
 
     ''' <summary>
-    ''' Builds and loads the main window as Module1 does; folder, when given, holds the
-    ''' dailylight.dat that it reads.
+    ''' Builds and loads the main window as Module1 does, with folder, when given, as the current
+    ''' folder, as a start from the Run key may have it.
     ''' </summary>
     Function OpenMain(Optional ByVal folder As String = Nothing) As frmDevotionHour
         Dim here As String = Directory.GetCurrentDirectory()
@@ -30,16 +30,38 @@ Module Ui
     End Function
 
     ''' <summary>
-    ''' A folder with a dailylight.dat whose January 1 and 2 readings each hold words long words.
+    ''' Puts readings in place of those that f read from dailylight.dat.
+    ''' </summary>
+    Sub UseReadings(ByVal f As frmDevotionHour, ByVal readings As String)
+        GetType(frmDevotionHour).GetField("dailylightData", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(f, readings)
+    End Sub
+
+    ''' <summary>
+    ''' Readings whose January 1 and 2 each hold words long words.
     ''' </summary>
     Function LongReadings(ByVal words As Integer) As String
-        Dim folder As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
-        Directory.CreateDirectory(folder)
         Dim text As String = String.Join(" ", Enumerable.Repeat(New String("W"c, 30), words))
         Dim day As String = "JANUARY {0}" & vbCrLf & text & vbCrLf & "EVENING" & vbCrLf & text & vbCrLf & vbCrLf
-        File.WriteAllText(Path.Combine(folder, "dailylight.dat"), String.Format(day, 1) & String.Format(day, 2))
-        Return folder
+        Return String.Format(day, 1) & String.Format(day, 2)
     End Function
+
+    ''' <summary>
+    ''' Runs action with a program of that name, made of the shell script's lines, first on the
+    ''' PATH; action gets the program's folder.
+    ''' </summary>
+    Sub WithProgram(ByVal name As String, ByVal script As String, ByVal action As Action(Of String))
+        Dim bin As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
+        Directory.CreateDirectory(bin)
+        File.WriteAllText(Path.Combine(bin, name), "#!/bin/sh" & vbLf & script & vbLf)
+        Process.Start("chmod", "+x """ & Path.Combine(bin, name) & """").WaitForExit()
+        Dim searched As String = Environment.GetEnvironmentVariable("PATH")
+        Environment.SetEnvironmentVariable("PATH", bin & ":" & searched)
+        Try
+            action(bin)
+        Finally
+            Environment.SetEnvironmentVariable("PATH", searched)
+        End Try
+    End Sub
 
     Function Shown(ByVal f As frmDevotionHour) As String
         Return CStr(GetType(frmDevotionHour).GetField("devotionText", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f))
