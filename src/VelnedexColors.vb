@@ -132,9 +132,10 @@ Module velnedexColors
         End With
         ' An angle of 90 runs the gradient from the top of r to its bottom. A rectangle with zero
         ' width or height makes this constructor throw.
-        Dim gb As New LinearGradientBrush(r, BGColor, BGColor, 90.0F)
-        gb.InterpolationColors = cb
-        g.FillRectangle(gb, r)
+        Using gb As New LinearGradientBrush(r, BGColor, BGColor, 90.0F)
+            gb.InterpolationColors = cb
+            g.FillRectangle(gb, r)
+        End Using
     End Sub
 
 End Module

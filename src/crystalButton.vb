@@ -90,13 +90,14 @@ Partial Public Class crystalButton
                         ' and the pressed caption ignores alpha.
                         alpha = 250
                     Case State_MouseDown
-                        Dim attributes As New Imaging.ImageAttributes()
-                        ' A gamma above 1 darkens the strip for the pressed look.
-                        attributes.SetGamma(1.6F)
-                        Dim j As Integer
-                        For j = 0 To Me.Width Step vstrip.Width
-                            g.DrawImage(vstrip.Image, New Rectangle(j, 0, vstrip.Width, Me.Height), 0, 0, vstrip.Width, vstrip.Height, GraphicsUnit.Pixel, attributes)
-                        Next
+                        Using attributes As New Imaging.ImageAttributes()
+                            ' A gamma above 1 darkens the strip for the pressed look.
+                            attributes.SetGamma(1.6F)
+                            Dim j As Integer
+                            For j = 0 To Me.Width Step vstrip.Width
+                                g.DrawImage(vstrip.Image, New Rectangle(j, 0, vstrip.Width, Me.Height), 0, 0, vstrip.Width, vstrip.Height, GraphicsUnit.Pixel, attributes)
+                            Next
+                        End Using
                     Case State_MouseOver
                         Dim z As Integer
                         For z = 0 To Me.Width Step vstrip.Width
@@ -147,6 +148,7 @@ Partial Public Class crystalButton
 
                 End If
 
+                path.Dispose()
                 g = Nothing
             End With
         Catch ex As Exception

@@ -320,12 +320,12 @@ Public Class frmDevotionHour
         e.Graphics.DrawString("Welcome to Our Daily Light.", New Font("Tahomas", 12), Brushes.Black, 37, 87)
         e.Graphics.DrawString("Welcome to Our Daily Light.", New Font("Tahomas", 12), Brushes.White, 35, 85)
 
-        ' This is a 12-hour clock without zero padding, so 14:05:09 shows as "2:5:9 PM". Timer3
-        ' redraws it every second.
-        If Now.Hour > 12 Then
-            e.Graphics.DrawString((Now.Hour - 12).ToString & ":" & Now.Minute.ToString & ":" & Now.Second.ToString & " PM", New Font("Tahomas", 20, FontStyle.Bold), New SolidBrush(Color.FromArgb(200, Color.Black)), 180, 5)
+        ' This is a 12-hour clock without zero padding, so 14:05:09 shows as "2:5:9 PM", noon as
+        ' 12 PM and midnight as 12 AM. Timer3 redraws it every second.
+        If Now.Hour >= 12 Then
+            e.Graphics.DrawString(((Now.Hour + 11) Mod 12 + 1).ToString & ":" & Now.Minute.ToString & ":" & Now.Second.ToString & " PM", New Font("Tahomas", 20, FontStyle.Bold), New SolidBrush(Color.FromArgb(200, Color.Black)), 180, 5)
         Else
-            e.Graphics.DrawString(Now.Hour.ToString & ":" & Now.Minute.ToString & ":" & Now.Second.ToString & " AM", New Font("Tahomas", 20, FontStyle.Bold), New SolidBrush(Color.FromArgb(200, Color.Black)), 180, 5)
+            e.Graphics.DrawString(((Now.Hour + 11) Mod 12 + 1).ToString & ":" & Now.Minute.ToString & ":" & Now.Second.ToString & " AM", New Font("Tahomas", 20, FontStyle.Bold), New SolidBrush(Color.FromArgb(200, Color.Black)), 180, 5)
         End If
 
     End Sub
@@ -409,6 +409,7 @@ Public Class frmDevotionHour
     ''' Each call makes a new NotifyIcon that shares ContextMenu1 with the Options buttons.
     ''' </summary>
     Public Sub ShowNotif()
+        HideNotif()
         nt = New NotifyIcon()
         nt.Icon = Me.Icon
         nt.ContextMenu = Me.ContextMenu1
@@ -421,6 +422,7 @@ Public Class frmDevotionHour
         Try
             If Not IsNothing(nt) Then
                 nt.Visible = False
+                nt.Dispose()
                 nt = Nothing
             End If
         Catch ex As Exception
@@ -492,11 +494,13 @@ Public Class frmDevotionHour
             Dim Key As Microsoft.Win32.RegistryKey
             Key = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run", False)
             If Not IsNothing(Key) Then
-                If Not IsNothing(Key.GetValue(Application.ProductName)) Then
-                    Return True
-                Else
-                    Return False
-                End If
+                Using Key
+                    If Not IsNothing(Key.GetValue(Application.ProductName)) Then
+                        Return True
+                    Else
+                        Return False
+                    End If
+                End Using
             Else
                 Return False
             End If
@@ -517,7 +521,9 @@ Public Class frmDevotionHour
                 Dim Key As Microsoft.Win32.RegistryKey
                 Key = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run", True)
                 If Not IsNothing(Key) Then
-                    Key.SetValue(Application.ProductName, Application.ExecutablePath.Replace(".locked", ""))
+                    Using Key
+                        Key.SetValue(Application.ProductName, Application.ExecutablePath.Replace(".locked", ""))
+                    End Using
 
                 End If
 
@@ -525,7 +531,9 @@ Public Class frmDevotionHour
                 Dim Key As Microsoft.Win32.RegistryKey
                 Key = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run", True)
                 If Not IsNothing(Key) Then
-                    Key.DeleteValue(Application.ProductName)
+                    Using Key
+                        Key.DeleteValue(Application.ProductName)
+                    End Using
                 End If
 
             End If
@@ -745,7 +753,7 @@ Public Class frmDevotionHour
 
         Catch ex As Exception
             ev.Cancel = True
-            MsgBox("Cannot print page:\n" & ex.Message)
+            MsgBox("Cannot print page:" & vbCrLf & ex.Message)
         End Try
     End Sub
 

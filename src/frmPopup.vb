@@ -43,11 +43,12 @@ Public Class frmPopup
 
     Private Sub frmPopup_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
         If Me.Width > 0 And Me.Height > 0 Then
-            Dim ia As New ImageAttributes
+            Using ia As New ImageAttributes
 
-            ' This gamma applies only to this draw call and leaves the loaded bitmap unchanged.
-            ia.SetGamma(0.4)
-            e.Graphics.DrawImage(bg, New Rectangle(0, 0, Me.Width, Me.Height), 0, 0, bg.Width, bg.Height, GraphicsUnit.Pixel, ia)
+                ' This gamma applies only to this draw call and leaves the loaded bitmap unchanged.
+                ia.SetGamma(0.4)
+                e.Graphics.DrawImage(bg, New Rectangle(0, 0, Me.Width, Me.Height), 0, 0, bg.Width, bg.Height, GraphicsUnit.Pixel, ia)
+            End Using
         End If
     End Sub
 

@@ -51,8 +51,9 @@ Public Class frmSpeechOptions
     Private Sub frmSpeechOptions_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
         ' Update our background
         Dim r As New Rectangle(0, 0, Me.Width, Me.Height)
-        Dim lg As New Drawing2D.LinearGradientBrush(r, Color.LightSteelBlue, Color.Azure, 45)
-        e.Graphics.FillRectangle(lg, r)
+        Using lg As New Drawing2D.LinearGradientBrush(r, Color.LightSteelBlue, Color.Azure, 45)
+            e.Graphics.FillRectangle(lg, r)
+        End Using
     End Sub
 
     ''' <summary>

@@ -122,11 +122,18 @@ Public Class MainWindowTests
 
     <Fact>
     Sub StartWhenWindowsStartsStoresTheRunValueAndStartsInTheTray()
-        Dim run As RegistryKey = Registry.CurrentUser.CreateSubKey("Software\Microsoft\Windows\CurrentVersion\Run")
+        ' The key is read anew each time: under Mono a key left open does not see what the program
+        ' stored and closed.
+        Registry.CurrentUser.CreateSubKey("Software\Microsoft\Windows\CurrentVersion\Run").Close()
+        Dim stored As Func(Of Object) = Function()
+                                            Using run As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run")
+                                                Return run.GetValue("Daily Light")
+                                            End Using
+                                        End Function
         Using f As frmDevotionHour = OpenMain()
             f.mnuStartOnWindows.PerformClick()
             Assert.True(f.mnuStartOnWindows.Checked)
-            Assert.Equal(Application.ExecutablePath, run.GetValue("Daily Light"))
+            Assert.Equal(Application.ExecutablePath, stored())
             Try
                 Using started As frmDevotionHour = OpenMain()
                     Assert.True(started.StartUpMode())
@@ -137,7 +144,7 @@ Public Class MainWindowTests
                 f.mnuStartOnWindows.PerformClick()
             End Try
             Assert.False(f.mnuStartOnWindows.Checked)
-            Assert.Null(run.GetValue("Daily Light"))
+            Assert.Null(stored())
             Assert.False(f.StartUpMode())
         End Using
     End Sub
