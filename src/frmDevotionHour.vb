@@ -317,15 +317,15 @@ Public Class frmDevotionHour
         e.Graphics.DrawString(Application.ProductName, New Font("Tahoma", 25, FontStyle.Bold), Brushes.Black, 29, 49)
         e.Graphics.DrawString(Application.ProductName, New Font("Tahoma", 25, FontStyle.Bold), itemBrush, 25, 45)
 
-        e.Graphics.DrawString("Welcome to Our Daily Light.", New Font("Tahomas", 12), Brushes.Black, 37, 87)
-        e.Graphics.DrawString("Welcome to Our Daily Light.", New Font("Tahomas", 12), Brushes.White, 35, 85)
+        e.Graphics.DrawString("Welcome to Our Daily Light.", New Font("Tahoma", 12), Brushes.Black, 37, 87)
+        e.Graphics.DrawString("Welcome to Our Daily Light.", New Font("Tahoma", 12), Brushes.White, 35, 85)
 
         ' This is a 12-hour clock without zero padding, so 14:05:09 shows as "2:5:9 PM", noon as
         ' 12 PM and midnight as 12 AM. Timer3 redraws it every second.
         If Now.Hour >= 12 Then
-            e.Graphics.DrawString(((Now.Hour + 11) Mod 12 + 1).ToString & ":" & Now.Minute.ToString & ":" & Now.Second.ToString & " PM", New Font("Tahomas", 20, FontStyle.Bold), New SolidBrush(Color.FromArgb(200, Color.Black)), 180, 5)
+            e.Graphics.DrawString(((Now.Hour + 11) Mod 12 + 1).ToString & ":" & Now.Minute.ToString & ":" & Now.Second.ToString & " PM", New Font("Tahoma", 20, FontStyle.Bold), New SolidBrush(Color.FromArgb(200, Color.Black)), 180, 5)
         Else
-            e.Graphics.DrawString(((Now.Hour + 11) Mod 12 + 1).ToString & ":" & Now.Minute.ToString & ":" & Now.Second.ToString & " AM", New Font("Tahomas", 20, FontStyle.Bold), New SolidBrush(Color.FromArgb(200, Color.Black)), 180, 5)
+            e.Graphics.DrawString(((Now.Hour + 11) Mod 12 + 1).ToString & ":" & Now.Minute.ToString & ":" & Now.Second.ToString & " AM", New Font("Tahoma", 20, FontStyle.Bold), New SolidBrush(Color.FromArgb(200, Color.Black)), 180, 5)
         End If
 
     End Sub
