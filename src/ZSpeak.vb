@@ -39,7 +39,7 @@ Public Class ZSpeak
     ''' Only 1 (mono) or 2 (stereo) select an audio format. Any other value leaves the stream format
     ''' as it was.
     ''' </summary>
-    Private bVoiceChannels As Integer = 2
+    Private VoiceChannels As Integer = 2
 
 
     ''' <summary>
@@ -111,7 +111,6 @@ Public Class ZSpeak
             If Value > 10 Then Value = 10
             _rate = Value
             Me.Voice.Rate = Me._rate
-            Return
         End Set
     End Property
 
@@ -128,7 +127,6 @@ Public Class ZSpeak
             If Value > 100 Then Value = 100
             _vol = Value
             Me.Voice.Volume = _vol
-            Return
         End Set
     End Property
 
@@ -143,7 +141,6 @@ Public Class ZSpeak
         Set(ByVal Value As VoiceQuality)
             Me.VoiceQualityIndex = Value
             Me.ChangeOutput(Me.SelectedVoice)
-            Return
 
 
         End Set
@@ -151,14 +148,13 @@ Public Class ZSpeak
 
     Public Property SpeechChannels() As Integer ' 1 = mono, 2 = stereo
         Get
-            Return Me.bVoiceChannels
+            Return Me.VoiceChannels
         End Get
         Set(ByVal Value As Integer)
-            Me.bVoiceChannels = Value
+            Me.VoiceChannels = Value
             Me.ChangeOutput(Me.SelectedVoice)
 
 
-            Return
         End Set
     End Property
 
@@ -173,7 +169,6 @@ Public Class ZSpeak
         Set(ByVal Value As Integer)
             Me.OutputIndex = Value
             Me.ChangeOutput(Me.SelectedVoice)
-            Return
 
         End Set
     End Property
@@ -185,7 +180,6 @@ Public Class ZSpeak
         Set(ByVal Value As Integer)
             Me.SelectedVoice = Value
             Me.ChangeOutput(Me.SelectedVoice)
-            Return
 
         End Set
     End Property
@@ -208,7 +202,6 @@ Public Class ZSpeak
             Me.Voice = New SpeechLib.SpVoice
             Me.lstVoices = New ArrayList
 
-            Me.lstVoices.Clear()
 
 
             Dim objToken As SpeechLib.ISpeechObjectToken
@@ -227,7 +220,6 @@ Public Class ZSpeak
             Me.SelectedVoice = 0
 
             Me.lstOutput = New ArrayList
-            Me.lstOutput.Clear()
 
 
             If Me.Voice.GetAudioOutputs( _
@@ -286,7 +278,7 @@ Public Class ZSpeak
             ' Mono uses 8-bit samples and stereo uses 16-bit. Greatest stereo is 48000 × 2 bytes ×
             ' 2 channels = 192000 bytes/s, and lowest mono is 11025 bytes/s. Average and Poor both
             ' map to 16 kHz.
-            Select Case Me.bVoiceChannels
+            Select Case Me.VoiceChannels
                 Case 1 ' Mono
                     Select Case Me.VoiceQualityIndex
                         Case VoiceQuality.GreatestQuality
@@ -373,7 +365,7 @@ Public Class ZSpeak
 
             Dim fileStrm As SpeechLib.SpFileStream
             fileStrm = New SpeechLib.SpFileStream()
-            Select Case Me.bVoiceChannels
+            Select Case Me.VoiceChannels
                 Case 1 'mono
                     Select Case Me.VoiceQualityIndex
                         Case VoiceQuality.GreatestQuality
