@@ -135,22 +135,16 @@ Public Class frmDevotionHour
                     FoundType = CurrentMonth & " " & CurrentDay
                     NextDay = "EVENING"
                     ' Only the upper-case marker ends the morning; "evening" in its text does not.
-                    regexString = FoundType & ".*?(?-i:" & NextDay.ToUpper & ")"
+                    regexString = FoundType & ".*?(?-i:" & NextDay & ")"
                     'This will find morning
                     r = New Regex(regexString, RegexOptions.IgnoreCase Or RegexOptions.Compiled Or RegexOptions.Singleline Or RegexOptions.CultureInvariant)
-                    Dim f As String = r.Match(FoundDay).ToString
-
-                    FoundDay = f
+                    FoundDay = r.Match(FoundDay).ToString
                 Else
                     'Evening
 
                     FoundType = "EVENING"
-                    NextDay = "</div>"
-                    regexString = FoundType & ".*?" & NextDay.ToUpper
                     'This will find evening
-                    Dim Index As Integer = FoundDay.IndexOf(FoundType)
-                    Dim f As String = FoundDay.Substring(Index)
-                    FoundDay = f
+                    FoundDay = FoundDay.Substring(FoundDay.IndexOf(FoundType))
 
                 End If
                 If FoundDay.Length > 0 Then
@@ -272,7 +266,6 @@ Public Class frmDevotionHour
 
 
     Public Function GetTodaysDevotion() As Boolean
-        Dim mth As String = Months(CurrentDate.Month)
         Dim dayNum As String = CurrentDate.Day.ToString
         Return getDevotion(CurrentDate.Month, dayNum)
     End Function
