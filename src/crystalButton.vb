@@ -105,10 +105,6 @@ Partial Public Class crystalButton
                         Next
                         g.FillPath(lbOver, path)
                 End Select
-                Dim outLine As Pen
-                Dim border As Drawing2D.LinearGradientBrush
-                border = New Drawing2D.LinearGradientBrush(rect, SystemColors.ControlLight, SystemColors.ControlDark, 90)
-                outLine = New Pen(border, 1)
                 ' Dark lines along the bottom and right edges, drawn over the outline, give the
                 ' button a lower-right edge.
                 g.DrawPath(Pens.DimGray, path)
@@ -119,7 +115,7 @@ Partial Public Class crystalButton
                 ' size rather than one point larger.
                 If state = State_MouseDown Then
                     Dim drawformat As New StringFormat
-                    Dim newRect As New RectangleF(1.0F, 1.0F, CSng(Me.Width - 2), CSng(Me.Height - 2 + 1))
+                    Dim newRect As New RectangleF(1.0F, 1.0F, Me.Width - 2, Me.Height - 2 + 1)
                     Dim brush As New Drawing2D.LinearGradientBrush(newRect, Color.Black, Color.Black, 90.0F)
                     Dim font As New Font(Me.Font.Name, Me.Font.Size, FontStyle.Bold)
                     drawformat.Alignment = StringAlignment.Center
@@ -127,10 +123,10 @@ Partial Public Class crystalButton
                     g.DrawString(Caption, font, brush, newRect, drawformat)
                 Else
                     Dim drawformat As New StringFormat
-                    Dim newRect As New RectangleF(3.0F, 1.0F, CSng(Me.Width - 2 + 1), CSng(Me.Height - 2 + 1))
+                    Dim newRect As New RectangleF(3.0F, 1.0F, Me.Width - 2 + 1, Me.Height - 2 + 1)
                     ' The coloured copy sits one pixel left of and above the black copy drawn
                     ' first, so the black shows as a drop shadow.
-                    Dim shift As New RectangleF(2.0F, 0.0F, CSng(Me.Width - 2), CSng(Me.Height - 2))
+                    Dim shift As New RectangleF(2.0F, 0.0F, Me.Width - 2, Me.Height - 2)
                     Dim brush As New Drawing2D.LinearGradientBrush(newRect, Color.FromArgb(CInt(alpha), Color.Black), Color.FromArgb(CInt(alpha), Color.Black), 90.0F)
                     Dim bshift As New Drawing2D.LinearGradientBrush(shift, Color.FromArgb(CInt(alpha), velnedexColors.ButtonTextColor), Color.FromArgb(CInt(alpha), velnedexColors.ButtonTextColor), 90.0F)
                     ' When disabled, only the coloured layer turns grey and the black shadow
@@ -149,7 +145,6 @@ Partial Public Class crystalButton
                 End If
 
                 path.Dispose()
-                g = Nothing
             End With
         Catch ex As Exception
         End Try
