@@ -240,19 +240,19 @@ Public Class frmDevotionHour
     End Sub
 
     ''' <summary>
-    ''' Loads the reading for MonthIndex and DayName in the year of DateTimePicker1, morning or
+    ''' Loads the reading for MonthIndex and DayNumber in the year of DateTimePicker1, morning or
     ''' evening by RadioButton1. Returns True whenever it completes; a reading that is not found
     ''' shows as empty text.
     ''' </summary>
-    Public Function getDevotion(ByVal MonthIndex As Integer, ByVal DayName As String) As Boolean
+    Public Function getDevotion(ByVal MonthIndex As Integer, ByVal DayNumber As String) As Boolean
         lastMonth = Months(MonthIndex)
-        lastDay = DayName
+        lastDay = DayNumber
 
         If RadioButton1.Checked Then
 
-            devotionText = Me.getDevotion(New Date(DateTimePicker1.Value.Year, MonthIndex, Integer.Parse(DayName)), True)
+            devotionText = Me.getDevotion(New Date(DateTimePicker1.Value.Year, MonthIndex, Integer.Parse(DayNumber)), True)
         Else
-            devotionText = Me.getDevotion(New Date(DateTimePicker1.Value.Year, MonthIndex, Integer.Parse(DayName)), False)
+            devotionText = Me.getDevotion(New Date(DateTimePicker1.Value.Year, MonthIndex, Integer.Parse(DayNumber)), False)
 
         End If
 
